@@ -1,13 +1,15 @@
 using System;
 using System.Collections.Generic;
+using System.ComponentModel;
 using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
+using PrivoTra;
 using PrivoTra.Calendars;
 
 namespace PrivoTra.OwnerDrawDemo
 {
-	public class MainForm : Form
+	public partial class MainForm : Form
 	{
 		DailyCalendar dailyCalendar1;
 
@@ -17,14 +19,19 @@ namespace PrivoTra.OwnerDrawDemo
 
 		public MainForm()
 		{
+			// Required for Windows Form Designer support
 			InitializeComponent();
 
+			// Read in the Garfield image
 			// The name is resolved relative to MainForm's namespace, so the resource must be
 			// embedded as PrivoTra.OwnerDrawDemo.Garfield.gif.
 			Stream s = GetType().Assembly.GetManifestResourceStream(GetType(), "Garfield.gif");
 			garfieldImage = Image.FromStream(s);
 		}
 
+		/// <summary>
+		/// Clean up any resources being used.
+		/// </summary>
 		protected override void Dispose(bool disposing)
 		{
 			if (disposing && components != null)
@@ -70,16 +77,29 @@ namespace PrivoTra.OwnerDrawDemo
 			this.ResumeLayout(false);
 		}
 
+		/// <summary>
+		/// Once UserPaint is set, this handler draws every rectangle the booking occupies.
+		/// </summary>
 		void dailyCalendar1_PaintAppointment(object sender, PaintAppointmentEventArgs args)
 		{
+			// Tell the calendar we're doing the drawing from now on
 			args.UserPaint = true;
+
+			// Paint all parts of an appointment
 			foreach (Rectangle rect in dailyCalendar1.GetAppointmentRectangles(args.Appointment, true))
 			{
+				// Titled bookings keep the standard drawing with a circle on top; untitled ones
+				// get only the background, under the stretched image.
 				if (args.Appointment.Text != "")
 				{
+					// Draw default appointment
 					dailyCalendar1.DrawAppointment(args.Graphics, args.Appointment);
+					// Draw a circle in the center of the appointment
 					int centerX = rect.Left + rect.Width / 2;
+					// For a rectangle at Left 100, Width 81, integer division gives centerX 140;
+					// starting the 60-pixel box 30 before the centre keeps the circle centred.
 					int centerY = rect.Top + rect.Height / 2;
+					// The pen holds a GDI handle, so it is released after each circle.
 					using (Pen pen = new Pen(Color.Navy, 5f))
 					{
 						// A 60-pixel circle centred in the rectangle; for left 20 and width 100,
@@ -89,7 +109,10 @@ namespace PrivoTra.OwnerDrawDemo
 				}
 				else
 				{
+					// Draw default background
 					dailyCalendar1.DrawAppointment(args.Graphics, args.Appointment, DrawAppointmentPart.Background);
+
+					// Draw from image a bitmap into appointment rectangle
 					args.Graphics.DrawImage(garfieldImage, rect);
 				}
 			}

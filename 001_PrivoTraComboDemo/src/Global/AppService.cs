@@ -24,10 +24,10 @@ namespace PrivoTra.ComboDemo.Global
 		/// rejects the request.
 		/// </summary>
 		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Retrieve", RequestNamespace="http://tempuri.org/", ResponseNamespace="http://tempuri.org/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
-		public AppsDataSet Retrieve(string name) {
+		public Apps Retrieve(string name) {
 			object[] results = this.Invoke("Retrieve", new object[] {name});
 			// The deserialized response carries one value, the dataset, at index zero.
-			return ((AppsDataSet)(results[0]));
+			return ((Apps)(results[0]));
 		}
 		
 		/// <summary>
@@ -37,19 +37,19 @@ namespace PrivoTra.ComboDemo.Global
 			return this.BeginInvoke("Retrieve", new object[] {name}, callback, asyncState);
 		}
 		
-		public AppsDataSet EndRetrieve(System.IAsyncResult asyncResult) {
+		public Apps EndRetrieve(System.IAsyncResult asyncResult) {
 			object[] results = this.EndInvoke(asyncResult);
-			return ((AppsDataSet)(results[0]));
+			return ((Apps)(results[0]));
 		}
 		
 		[System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/Store", RequestNamespace="http://tempuri.org/", ResponseNamespace="http://tempuri.org/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
-		public void Store(AppsDataSet newDS) {
+		public void Store(Apps newDS) {
 			// The call has no return value, but it still blocks until the server replies and
 			// throws if it reports a fault.
 			this.Invoke("Store", new object[] {newDS});
 		}
 		
-		public System.IAsyncResult BeginStore(AppsDataSet newDS, System.AsyncCallback callback, object asyncState) {
+		public System.IAsyncResult BeginStore(Apps newDS, System.AsyncCallback callback, object asyncState) {
 			return this.BeginInvoke("Store", new object[] {newDS}, callback, asyncState);
 		}
 		
