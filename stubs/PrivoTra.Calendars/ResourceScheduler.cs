@@ -120,12 +120,13 @@ namespace PrivoTra.Calendars
         internal override IEnumerable<Rectangle> Rectangles(Appointment a, Rectangle b)
         {
             if (a.ResourceIndex >= RowCount) yield break;
-            foreach (KeyValuePair<DateTime, DateTime> o in Occurrences(a, DateTime.MinValue, DateTime.MaxValue))
+            // A recurring appointment is shown on its days in view; any other where it is, for scrolling.
+            bool recurring = a.IsRecurring;
+            foreach (KeyValuePair<DateTime, DateTime> o in Occurrences(a, recurring ? ViewStart : DateTime.MinValue, recurring ? ViewStart.AddMinutes(Columns(b) * Slot) : DateTime.MaxValue))
             {
                 int x1 = b.X + LeftResourceWidth + (int)((o.Key - ViewStart).TotalMinutes * ColumnWidth / Slot);
                 int x2 = b.X + LeftResourceWidth + (int)((o.Value - ViewStart).TotalMinutes * ColumnWidth / Slot);
                 yield return new Rectangle(x1, b.Y + HeaderHeight + a.ResourceIndex * RowHeight + 4, Math.Max(4, x2 - x1), RowHeight - 8);
-                if (!a.IsRecurring) yield break;
             }
         }
 
