@@ -63,7 +63,7 @@ namespace PrivoTra.GanttDemo
       int firstResourceIndex = appointment.ResourceIndex;
       for (; rs.Resources[firstResourceIndex].BackColor == Color.Empty; firstResourceIndex--) { }
       Appointment summaryAppointment = null;
-      int lastResourceIndex = appointment.ResourceIndex;
+      int lastResourceIndex = firstResourceIndex + 1;
       for (; lastResourceIndex < rs.Resources.Count && rs.Resources[lastResourceIndex].BackColor == Color.Empty; lastResourceIndex++) { }
 
       DateTime minStart = DateTime.MaxValue;

@@ -11,10 +11,15 @@ namespace PrivoTra.Forms
     public class AppointmentForm : Form
     {
         readonly TextBox text = new TextBox { Left = 80, Top = 10, Width = 200 };
-        readonly DateTimePicker start = new DateTimePicker { Left = 80, Top = 40, Width = 200, Format = DateTimePickerFormat.Custom, CustomFormat = "g" };
-        readonly DateTimePicker end = new DateTimePicker { Left = 80, Top = 70, Width = 200, Format = DateTimePickerFormat.Custom, CustomFormat = "g" };
+        readonly DateTimePicker start = new DateTimePicker { Left = 80, Top = 40, Width = 200, Format = DateTimePickerFormat.Custom, CustomFormat = Pattern };
+        readonly DateTimePicker end = new DateTimePicker { Left = 80, Top = 70, Width = 200, Format = DateTimePickerFormat.Custom, CustomFormat = Pattern };
         readonly CheckBox allDay = new CheckBox { Left = 80, Top = 100, Text = "All day" };
         Appointment appointment;
+
+        static string Pattern
+        {
+            get { return System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern + " " + System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern; }
+        }
 
         public AppointmentForm(Control calendar)
         {
@@ -30,8 +35,8 @@ namespace PrivoTra.Forms
                 appointment.End = end.Value;
                 appointment.AllDayEvent = allDay.Checked;
             };
-            Controls.AddRange(new Control[] { new Label { Text = "Text", Left = 10, Top = 13 }, text, new Label { Text = "Start", Left = 10, Top = 43 }, start,
-                new Label { Text = "End", Left = 10, Top = 73 }, end, allDay, ok, cancel });
+            Controls.AddRange(new Control[] { new Label { Text = "Text", Width = 65, Left = 10, Top = 13 }, text, new Label { Text = "Start", Width = 65, Left = 10, Top = 43 }, start,
+                new Label { Text = "End", Width = 65, Left = 10, Top = 73 }, end, allDay, ok, cancel });
             AcceptButton = ok;
             CancelButton = cancel;
         }

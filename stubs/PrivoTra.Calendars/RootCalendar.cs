@@ -281,8 +281,8 @@ namespace PrivoTra.Calendars
             if (header >= 0) SelectedResource = header;
             if (e.Button == MouseButtons.Right)
             {
-                if (hit != null) Select(hit);
-                else if (cell != null) SelectCell(cell);
+                Select(hit);
+                if (hit == null && cell != null) SelectCell(cell);
                 ContextMenuStrip menu = hit != null ? AppointmentMenuStrip : header >= 0 ? ResourceMenuStrip : cell != null ? DateTimeMenuStrip : null;
                 menuShown = menu != null;
                 if (menu != null) menu.Show(this, e.Location);
