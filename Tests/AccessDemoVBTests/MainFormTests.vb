@@ -106,4 +106,16 @@ Public Class MainFormTests
         form.DeleteSelectedAppointmentToolStripMenuItem.PerformClick()
         Assert.Equal(New String() {"Customer visit 15 11:00", "Code review 16 08:00"}, Stored())
     End Sub
+
+    <Fact>
+    Public Sub DatabaseOneFolderUpIsFound()
+        Dim beside As String = Path.Combine(AppContext.BaseDirectory, "Appointments.mdb")
+        Dim above As String = Path.Combine(AppContext.BaseDirectory, "..", "Appointments.mdb")
+        File.Move(beside, above)
+        Try
+            Assert.Equal(4, Stored().Count)
+        Finally
+            File.Delete(above)
+        End Try
+    End Sub
 End Class
