@@ -157,7 +157,8 @@ namespace PrivoTra.Calendars
         {
             // GrowString: a bar in a chain cannot start before its predecessor ends.
             int i = Appointments.IndexOf(a);
-            if (GrowMode == GrowMode.GrowString && Appointments.Any(p => (p.Successors.Contains(a) || (p.LinkWithNext && Appointments.IndexOf(p) == i - 1)) && p.End > a.Start))
+            Appointment previous = i > 0 ? Appointments[i - 1] : null;
+            if (GrowMode == GrowMode.GrowString && Appointments.Any(p => (p.Successors.Contains(a) || (p == previous && p.LinkWithNext)) && p.End > a.Start))
                 return false;
             return base.Allowed(a);
         }

@@ -45,15 +45,15 @@ namespace PrivoTra.Calendars
         internal override List<Cell> Cells(Rectangle b)
         {
             List<Cell> cells = new List<Cell>();
-            int w = ColumnWidth(b);
+            int w = ColumnWidth(b), top = RowsTop(b), rows = Rows(b);
             for (int c = 0; c < visibleColumns; c++)
             {
                 int x = b.X + HourWidth + c * w;
                 cells.Add(new Cell { Bounds = new Rectangle(x, b.Y + RowHeight, w, AllDayHeight), Begin = Day(c), End = Day(c + 1) });
-                for (int r = 0; r < Rows(b); r++)
+                for (int r = 0; r < rows; r++)
                 {
                     DateTime begin = Day(c) + firstHour + TimeSpan.FromMinutes(r * Slot);
-                    cells.Add(new Cell { Bounds = new Rectangle(x, RowsTop(b) + r * RowHeight, w, RowHeight), Begin = begin, End = begin.AddMinutes(Slot) });
+                    cells.Add(new Cell { Bounds = new Rectangle(x, top + r * RowHeight, w, RowHeight), Begin = begin, End = begin.AddMinutes(Slot) });
                 }
             }
             return cells;
@@ -70,9 +70,10 @@ namespace PrivoTra.Calendars
             }
             for (int c = 0; c < visibleColumns; c++)
                 DrawLabel(g, new Rectangle(b.X + HourWidth + c * w, b.Y, w, RowHeight), DaysLabelColor, DaysLabelColorSecond, Day(c).ToString("ddd d MMM"), StringAlignment.Center);
-            DrawLabel(g, new Rectangle(b.X, b.Y, HourWidth, RowsTop(b) - b.Y), HoursLabelColor, HoursLabelColorSecond, "", StringAlignment.Center);
-            for (int r = 0; r < Rows(b); r++)
-                DrawLabel(g, new Rectangle(b.X, RowsTop(b) + r * RowHeight, HourWidth, RowHeight), HoursLabelColor, HoursLabelColorSecond, DateTime.Today.Add(firstHour).AddMinutes(r * Slot).ToString("t"), StringAlignment.Far);
+            int top = RowsTop(b), rows = Rows(b);
+            DrawLabel(g, new Rectangle(b.X, b.Y, HourWidth, top - b.Y), HoursLabelColor, HoursLabelColorSecond, "", StringAlignment.Center);
+            for (int r = 0; r < rows; r++)
+                DrawLabel(g, new Rectangle(b.X, top + r * RowHeight, HourWidth, RowHeight), HoursLabelColor, HoursLabelColorSecond, DateTime.Today.Add(firstHour).AddMinutes(r * Slot).ToString("t"), StringAlignment.Far);
         }
 
         internal override IEnumerable<Rectangle> Rectangles(Appointment a, Rectangle b)
@@ -90,6 +91,7 @@ namespace PrivoTra.Calendars
                 }
                 yield break;
             }
+            int rowsTop = RowsTop(b);
             for (int c = 0; c < visibleColumns; c++)
             {
                 DateTime top = Day(c) + firstHour;
@@ -98,8 +100,8 @@ namespace PrivoTra.Calendars
                     DateTime s = o.Key > top ? o.Key : top, e = o.Value < Day(c + 1) ? o.Value : Day(c + 1);
                     if (e <= s) continue;
                     int lanes, lane = Lane(a, Day(c), out lanes);
-                    int y1 = RowsTop(b) + (int)((s - top).TotalMinutes * RowHeight / Slot);
-                    int y2 = RowsTop(b) + (int)((e - top).TotalMinutes * RowHeight / Slot);
+                    int y1 = rowsTop + (int)((s - top).TotalMinutes * RowHeight / Slot);
+                    int y2 = rowsTop + (int)((e - top).TotalMinutes * RowHeight / Slot);
                     int lw = (w - 8) / lanes;
                     yield return new Rectangle(b.X + HourWidth + c * w + 2 + lane * lw, y1, lw, Math.Max(4, y2 - y1));
                 }
