@@ -44,9 +44,9 @@ namespace PrivoTra.GanttDemo
       this.CancelButton = this.buttonCancel;
       this.ClientSize = new System.Drawing.Size(284, 135);
       this.Controls.AddRange(new System.Windows.Forms.Control[] {
-        new System.Windows.Forms.Label { Text = "Title", Location = new System.Drawing.Point(12, 15) },
-        new System.Windows.Forms.Label { Text = "Image index", Location = new System.Drawing.Point(12, 43) },
-        new System.Windows.Forms.Label { Text = "ID", Location = new System.Drawing.Point(12, 71) },
+        new System.Windows.Forms.Label { Text = "Title", Location = new System.Drawing.Point(12, 15), Width = 75 },
+        new System.Windows.Forms.Label { Text = "Image index", Location = new System.Drawing.Point(12, 43), Width = 75 },
+        new System.Windows.Forms.Label { Text = "ID", Location = new System.Drawing.Point(12, 71), Width = 75 },
         this.TitleEdit, this.ImageIndexEdit, this.IDEdit, this.buttonOK, this.buttonCancel});
       this.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog;
       this.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent;

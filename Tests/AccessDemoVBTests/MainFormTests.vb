@@ -99,12 +99,38 @@ Public Class MainFormTests
         Assert.Equal(New String() {"Team meeting 14 09:30", "Code review 16 08:00", "Release planning 17 13:00", "Lunch 17 11:30"}, Stored())
     End Sub
 
+    ' A left click with Ctrl held, as the window system sends it.
+    Private Sub ControlClick(ByVal p As Point)
+        Dim wndProc As MethodInfo = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each msg As Integer In New Integer() {&H201, &H202}
+            wndProc.Invoke(Cal, New Object() {Message.Create(Cal.Handle, msg, New IntPtr(&H9), New IntPtr(p.Y << 16 Or p.X))})
+        Next
+    End Sub
+
     <Fact>
-    Public Sub DeleteMenuRemovesAllSelectedAppointments()
-        Cal.Appointments.Selected.Add(Cal.Appointments(0))
-        Cal.Appointments.Selected.Add(Cal.Appointments(3))
+    Public Sub DeleteMenuRemovesAllAppointmentsSelectedWithCtrlClick()
+        Mouse("Down", Middle(Cal.Appointments(0)))
+        Mouse("Up", Middle(Cal.Appointments(0)))
+        ControlClick(Middle(Cal.Appointments(3)))
         form.DeleteSelectedAppointmentToolStripMenuItem.PerformClick()
         Assert.Equal(New String() {"Customer visit 15 11:00", "Code review 16 08:00"}, Stored())
+    End Sub
+
+    <Fact>
+    Public Sub ScrollingDownLetsAnAppointmentMoveToTheEvening()
+        Cal.Controls.OfType(Of VScrollBar)().Single().Value = 12 * 60
+        Dim planning As Point = Middle(Cal.Appointments(3))
+        Mouse("Down", planning)
+        Mouse("Move", planning + New Size(0, 10 * 20))
+        Mouse("Up", planning)
+        Assert.Contains("Release planning 17 18:00", Stored())
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOnTheHoursWithNothingSelectedMakesNothing()
+        Mouse("Down", New Point(10, 100))
+        Raise(Cal, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal(4, Cal.Appointments.Count)
     End Sub
 
     <Fact>

@@ -130,10 +130,16 @@ namespace PrivoTra.Calendars
             }
         }
 
+        // The time area, right of the resource columns and below the dates.
+        protected override Rectangle AppointmentArea(Rectangle b)
+        {
+            return new Rectangle(b.X + LeftResourceWidth, b.Y + HeaderHeight, b.Width - LeftResourceWidth, b.Height - HeaderHeight);
+        }
+
         // Connectors from each bar to the next one (LinkWithNext) and to its successors.
         protected override void DrawOverlay(Graphics g, Rectangle b)
         {
-            g.SetClip(new Rectangle(b.X + LeftResourceWidth, b.Y + HeaderHeight, b.Width - LeftResourceWidth, b.Height - HeaderHeight));
+            g.SetClip(AppointmentArea(b));
             for (int i = 0; i < Appointments.Count; i++)
             {
                 Appointment a = Appointments[i];

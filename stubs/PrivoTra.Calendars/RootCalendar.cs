@@ -29,7 +29,7 @@ namespace PrivoTra.Calendars
         Cell dragOrigin, anchor, lastCell;
         DateTime dragStart, dragEnd, validStart, validEnd;
         int dragResource, validResource;
-        bool dragging, editNew, menuShown;
+        bool dragging, editNew, menuShown, controlClick;
         TextBox editor;
 
         protected RootCalendar()
@@ -81,6 +81,8 @@ namespace PrivoTra.Calendars
         // The area the view is laid out in: the client area, or the page while printing.
         protected Rectangle Area { get { return printArea ?? ViewBounds; } }
         protected virtual Rectangle ViewBounds { get { return ClientRectangle; } }
+        // The part of the area b that appointments are shown in.
+        protected virtual Rectangle AppointmentArea(Rectangle b) { return b; }
 
         internal abstract List<Cell> Cells(Rectangle b);
         // The rectangles of the appointment, unclipped, in the area b.
@@ -94,7 +96,7 @@ namespace PrivoTra.Calendars
             IEnumerable<Rectangle> rects = Rectangles(appointment, b);
             if (visibleOnly)
             {
-                rects = rects.Select(r => Rectangle.Intersect(r, b)).Where(r => r.Width > 0 && r.Height > 0);
+                rects = rects.Select(r => Rectangle.Intersect(r, AppointmentArea(b))).Where(r => r.Width > 0 && r.Height > 0);
             }
             return rects.ToArray();
         }
@@ -141,6 +143,7 @@ namespace PrivoTra.Calendars
             Rectangle b = Area;
             g.SetClip(b);
             DrawGrid(g, b);
+            g.SetClip(AppointmentArea(b));
             foreach (Appointment a in Appointments.ToList())
             {
                 if (GetAppointmentRectangles(a, true).Length == 0) continue;
@@ -148,6 +151,7 @@ namespace PrivoTra.Calendars
                 if (PaintAppointment != null) PaintAppointment(this, args);
                 if (!args.UserPaint) DrawAppointment(g, a);
             }
+            g.SetClip(b);
             DrawOverlay(g, b);
             g.ResetClip();
         }
@@ -161,20 +165,23 @@ namespace PrivoTra.Calendars
 
         public void DrawAppointment(Graphics g, Appointment appointment, DrawAppointmentPart part)
         {
-            foreach (Rectangle r in GetAppointmentRectangles(appointment, true))
+            Rectangle area = AppointmentArea(Area);
+            foreach (Rectangle whole in GetAppointmentRectangles(appointment, false))
             {
+                Rectangle r = Rectangle.Intersect(whole, area);
+                if (r.Width <= 0 || r.Height <= 0) continue;
                 if (!NoFills)
                 {
                     using (Brush brush = new SolidBrush(appointment.BackColor.IsEmpty ? Color.White : appointment.BackColor))
                         g.FillRectangle(brush, r);
                     if (!appointment.BusyColor.IsEmpty)
                         using (Brush brush = new SolidBrush(appointment.BusyColor))
-                            g.FillRectangle(brush, r.X, r.Y, Math.Min(5, r.Width), r.Height);
+                            g.FillRectangle(brush, Rectangle.Intersect(r, new Rectangle(whole.X, whole.Y, 5, whole.Height)));
                 }
                 if (part == DrawAppointmentPart.Background) continue;
                 if (appointment.Progress > 0 && !appointment.ProgressColor.IsEmpty && !NoFills)
                     using (Brush brush = new SolidBrush(appointment.ProgressColor))
-                        g.FillRectangle(brush, r.X, r.Bottom - r.Height / 3, r.Width * Math.Min(100, appointment.Progress) / 100, r.Height / 3);
+                        g.FillRectangle(brush, Rectangle.Intersect(r, new Rectangle(whole.X, whole.Bottom - whole.Height / 3, (int)(whole.Width * (long)Math.Min(100, appointment.Progress) / 100), whole.Height / 3)));
                 bool selected = Appointments.Selected.Contains(appointment) && !Printing;
                 using (Pen pen = new Pen(Color.Black, selected ? 3 : 1))
                     g.DrawRectangle(pen, r.X, r.Y, r.Width - 1, r.Height - 1);
@@ -289,7 +296,13 @@ namespace PrivoTra.Calendars
                 return;
             }
             if (e.Button != MouseButtons.Left) return;
-            if (hit != null)
+            if (hit != null && controlClick)
+            {
+                // Ctrl+click adds the appointment to the selection, or takes it out.
+                if (!Appointments.Selected.Remove(hit)) Appointments.Selected.Add(hit);
+                Invalidate();
+            }
+            else if (hit != null)
             {
                 Select(hit);
                 if (cell != null && BarClick(hit, cell)) return;
@@ -368,8 +381,10 @@ namespace PrivoTra.Calendars
 
         protected override void WndProc(ref Message m)
         {
+            const int WM_CONTEXTMENU = 0x007B, WM_LBUTTONDOWN = 0x0201, MK_CONTROL = 0x0008;
+            // Whether Ctrl is held at a left click.
+            if (m.Msg == WM_LBUTTONDOWN) controlClick = ((long)m.WParam & MK_CONTROL) != 0;
             // The general context menu is left out where a right-click has shown a more specific one.
-            const int WM_CONTEXTMENU = 0x007B;
             if (m.Msg == WM_CONTEXTMENU && menuShown)
             {
                 menuShown = false;
@@ -382,8 +397,11 @@ namespace PrivoTra.Calendars
         {
             base.OnDoubleClick(e);
             dragApp = null;
-            OnDefault(e);
+            if (HasSelection) OnDefault(e);
         }
+
+        // Default acts on the selected appointment or cells.
+        bool HasSelection { get { return Appointments.Selected.Count > 0 || SelectedDateEnd > SelectedDateBegin; } }
 
         protected override bool IsInputKey(Keys keyData)
         {
@@ -401,7 +419,7 @@ namespace PrivoTra.Calendars
                 OnAppointmentChanged(new AppointmentEventArgs(a, AppointmentChangeReason.DragCanceled, ProposalDbAction.NoAction));
             }
             else if (e.KeyCode == Keys.Delete) Delete();
-            else if (e.KeyCode == Keys.Enter) OnDefault(EventArgs.Empty);
+            else if (e.KeyCode == Keys.Enter && HasSelection) OnDefault(EventArgs.Empty);
         }
 
         protected override void OnKeyPress(KeyPressEventArgs e)

@@ -4,19 +4,29 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Globalization;
 using System.Linq;
+using System.Windows.Forms;
 
 namespace PrivoTra.Calendars
 {
     // Day columns from FirstDate, rows of HoursResolution from FirstHour, all-day appointments on top.
+    // A scroll bar moves the rows over the whole day.
     public class DailyCalendar : RootCalendar
     {
         const int HourWidth = 50;
         int visibleColumns = 1;
         TimeSpan firstHour = TimeSpan.FromHours(8);
+        // Its value is the minute of the day at the top row.
+        readonly VScrollBar scroll = new VScrollBar { Dock = DockStyle.Right, Maximum = 1439, Value = 480 };
+
+        public DailyCalendar()
+        {
+            scroll.ValueChanged += (s, e) => Invalidate();
+            Controls.Add(scroll);
+        }
 
         public DateTime FirstDate { get { return FirstDateTime; } set { FirstDateTime = value.Date; } }
         public int VisibleColumns { get { return visibleColumns; } set { visibleColumns = Math.Max(1, value); Invalidate(); } }
-        public TimeSpan FirstHour { get { return firstHour; } set { firstHour = value; Invalidate(); } }
+        public TimeSpan FirstHour { get { return firstHour; } set { firstHour = value; ScrollTo(value); } }
         public HoursResolutions HoursResolution { get; set; } = HoursResolutions.MinutesHalfHour;
         public TimeSpan WorkHourBegin { get; set; } = TimeSpan.FromHours(8);
         public TimeSpan WorkHourEnd { get; set; } = TimeSpan.FromHours(17);
@@ -30,6 +40,18 @@ namespace PrivoTra.Calendars
         public override int VisibleDays { get { return visibleColumns; } }
 
         int Slot { get { return (int)HoursResolution; } }
+        protected override Rectangle ViewBounds { get { return new Rectangle(0, 0, ClientSize.Width - scroll.Width, ClientSize.Height); } }
+        // The time of the top row: FirstHour moved by the scroll bar, or FirstHour itself when printing.
+        TimeSpan TopHour { get { return Printing ? firstHour : TimeSpan.FromMinutes(scroll.Value / Slot * Slot); } }
+        void ScrollTo(TimeSpan time) { scroll.Value = Math.Min(scroll.Maximum, (int)time.TotalMinutes); Invalidate(); }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            scroll.SmallChange = Slot;
+            scroll.LargeChange = Math.Max(1, Math.Min(1440, (Area.Bottom - RowsTop(Area)) / RowHeight * Slot));
+            base.OnPaint(e);
+        }
+
         int ColumnWidth(Rectangle b) { return Math.Max(1, (b.Width - HourWidth) / visibleColumns); }
         DateTime Day(int column) { return first.Date.AddDays(column); }
 
@@ -40,7 +62,7 @@ namespace PrivoTra.Calendars
 
         int AllDayHeight { get { return 18 * Math.Max(1, AllDayApps(Day(0), Day(visibleColumns)).Count); } }
         int RowsTop(Rectangle b) { return b.Y + RowHeight + AllDayHeight; }
-        int Rows(Rectangle b) { return Math.Max(0, Math.Min((int)((TimeSpan.FromDays(1) - firstHour).TotalMinutes / Slot), (b.Bottom - RowsTop(b)) / RowHeight)); }
+        int Rows(Rectangle b) { return Math.Max(0, Math.Min((int)((TimeSpan.FromDays(1) - TopHour).TotalMinutes / Slot), (b.Bottom - RowsTop(b)) / RowHeight)); }
 
         internal override List<Cell> Cells(Rectangle b)
         {
@@ -52,7 +74,7 @@ namespace PrivoTra.Calendars
                 cells.Add(new Cell { Bounds = new Rectangle(x, b.Y + RowHeight, w, AllDayHeight), Begin = Day(c), End = Day(c + 1) });
                 for (int r = 0; r < rows; r++)
                 {
-                    DateTime begin = Day(c) + firstHour + TimeSpan.FromMinutes(r * Slot);
+                    DateTime begin = Day(c) + TopHour + TimeSpan.FromMinutes(r * Slot);
                     cells.Add(new Cell { Bounds = new Rectangle(x, top + r * RowHeight, w, RowHeight), Begin = begin, End = begin.AddMinutes(Slot) });
                 }
             }
@@ -73,7 +95,7 @@ namespace PrivoTra.Calendars
             int top = RowsTop(b), rows = Rows(b);
             DrawLabel(g, new Rectangle(b.X, b.Y, HourWidth, top - b.Y), HoursLabelColor, HoursLabelColorSecond, "", StringAlignment.Center);
             for (int r = 0; r < rows; r++)
-                DrawLabel(g, new Rectangle(b.X, top + r * RowHeight, HourWidth, RowHeight), HoursLabelColor, HoursLabelColorSecond, DateTime.Today.Add(firstHour).AddMinutes(r * Slot).ToString("t"), StringAlignment.Far);
+                DrawLabel(g, new Rectangle(b.X, top + r * RowHeight, HourWidth, RowHeight), HoursLabelColor, HoursLabelColorSecond, DateTime.Today.Add(TopHour).AddMinutes(r * Slot).ToString("t"), StringAlignment.Far);
         }
 
         internal override IEnumerable<Rectangle> Rectangles(Appointment a, Rectangle b)
@@ -94,7 +116,7 @@ namespace PrivoTra.Calendars
             int rowsTop = RowsTop(b);
             for (int c = 0; c < visibleColumns; c++)
             {
-                DateTime top = Day(c) + firstHour;
+                DateTime top = Day(c) + TopHour;
                 foreach (KeyValuePair<DateTime, DateTime> o in Occurrences(a, Day(c), Day(c + 1)))
                 {
                     DateTime s = o.Key > top ? o.Key : top, e = o.Value < Day(c + 1) ? o.Value : Day(c + 1);
@@ -128,8 +150,8 @@ namespace PrivoTra.Calendars
         internal override void EnsureVisible(Appointment a)
         {
             if (a.Start < Day(0) || a.Start >= Day(visibleColumns)) FirstDate = a.Start;
-            if (!a.AllDayEvent && (a.Start.TimeOfDay < firstHour || a.Start.TimeOfDay >= firstHour + TimeSpan.FromMinutes(Rows(Area) * Slot)))
-                FirstHour = TimeSpan.FromMinutes((int)a.Start.TimeOfDay.TotalMinutes / Slot * Slot);
+            if (!a.AllDayEvent && (a.Start.TimeOfDay < TopHour || a.Start.TimeOfDay >= TopHour + TimeSpan.FromMinutes(Rows(Area) * Slot)))
+                ScrollTo(a.Start.TimeOfDay);
         }
     }
 
