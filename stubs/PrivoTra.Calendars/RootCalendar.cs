@@ -166,7 +166,8 @@ namespace PrivoTra.Calendars
         public void DrawAppointment(Graphics g, Appointment appointment, DrawAppointmentPart part)
         {
             Rectangle area = AppointmentArea(Area);
-            foreach (Rectangle whole in GetAppointmentRectangles(appointment, false))
+            Rectangle[] all = GetAppointmentRectangles(appointment, false);
+            foreach (Rectangle whole in all)
             {
                 Rectangle r = Rectangle.Intersect(whole, area);
                 if (r.Width <= 0 || r.Height <= 0) continue;
@@ -188,7 +189,6 @@ namespace PrivoTra.Calendars
                 Rectangle textArea = new Rectangle(r.X + 6, r.Y + 1, r.Width - 7, r.Height - 2);
                 g.DrawString(appointment.Text, appointment.Font ?? Font, Brushes.Black, textArea);
             }
-            Rectangle[] all = GetAppointmentRectangles(appointment, false);
             if (all.Length > 0 && part == DrawAppointmentPart.All)
             {
                 DrawTerminator(g, appointment.BeginTerminator, all[0].Left, all[0].Top + all[0].Height / 2);

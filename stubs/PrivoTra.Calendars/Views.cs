@@ -48,7 +48,7 @@ namespace PrivoTra.Calendars
         protected override void OnPaint(PaintEventArgs e)
         {
             scroll.SmallChange = Slot;
-            scroll.LargeChange = Math.Max(1, Math.Min(1440, (Area.Bottom - RowsTop(Area)) / RowHeight * Slot));
+            scroll.LargeChange = Math.Max(1, Math.Min(1440, RowsFit(Area) * Slot));
             base.OnPaint(e);
         }
 
@@ -62,7 +62,9 @@ namespace PrivoTra.Calendars
 
         int AllDayHeight { get { return 18 * Math.Max(1, AllDayApps(Day(0), Day(visibleColumns)).Count); } }
         int RowsTop(Rectangle b) { return b.Y + RowHeight + AllDayHeight; }
-        int Rows(Rectangle b) { return Math.Max(0, Math.Min((int)((TimeSpan.FromDays(1) - TopHour).TotalMinutes / Slot), (b.Bottom - RowsTop(b)) / RowHeight)); }
+        // The rows that fit below the day labels, and those of them the rest of the day fills.
+        int RowsFit(Rectangle b) { return (b.Bottom - RowsTop(b)) / RowHeight; }
+        int Rows(Rectangle b) { return Math.Max(0, Math.Min((int)((TimeSpan.FromDays(1) - TopHour).TotalMinutes / Slot), RowsFit(b))); }
 
         internal override List<Cell> Cells(Rectangle b)
         {
