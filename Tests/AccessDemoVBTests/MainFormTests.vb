@@ -85,6 +85,15 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub DoubleClickOnAnAppointmentMakesOneOverTheClickedCell()
+        Mouse("Down", Middle(Cal.Appointments(0)))
+        Mouse("Up", Middle(Cal.Appointments(0)))
+        Raise(Cal, "OnDoubleClick", EventArgs.Empty)
+        TypeAndEnter("X")
+        Assert.Contains("X 14 09:30", Stored())
+    End Sub
+
+    <Fact>
     Public Sub MovingTypingAndTheDeleteKeyReachTheDatabase()
         Dim meeting As Appointment = Cal.Appointments(0)
         Mouse("Down", Middle(meeting))

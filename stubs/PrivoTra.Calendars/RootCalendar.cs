@@ -296,6 +296,7 @@ namespace PrivoTra.Calendars
                 return;
             }
             if (e.Button != MouseButtons.Left) return;
+            if (cell != null) SelectCell(cell);
             if (hit != null && controlClick)
             {
                 // Ctrl+click adds the appointment to the selection, or takes it out.
@@ -316,7 +317,6 @@ namespace PrivoTra.Calendars
             else if (cell != null)
             {
                 Select(null);
-                SelectCell(cell);
                 anchor = cell;
             }
         }
