@@ -201,6 +201,7 @@ Public Class MainForm
             e.Graphics.DrawString("What You See Is What You Get", f, SystemBrushes.WindowText, e.PageBounds.X + 98, 160)
             e.Graphics.DrawString("PrintingMode.Standard", f, SystemBrushes.WindowText, e.PageBounds.X + 98, 200)
         End If
+        f.Dispose()
         ' The frame sits 2 px outside the print area on every side. For example, x+98 against
         ' x+100 and width-196 against width-200.
         e.Graphics.DrawRectangle(SystemPens.ControlText, e.PageBounds.X + 98, 298, e.PageBounds.Width - 196, 604)
