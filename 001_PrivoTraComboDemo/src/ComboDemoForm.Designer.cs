@@ -68,7 +68,7 @@ namespace PrivoTra.ComboDemo
             System.Windows.Forms.ToolStripMenuItem fileToolStripMenuItem;
             System.Windows.Forms.ToolStripSeparator toolStripSeparator1;
             System.Windows.Forms.ToolStripSeparator toolStripSeparator2;
-            System.Windows.Forms.ToolStripMenuItem aDONETToolStripMenuItem;
+            System.Windows.Forms.ToolStripMenuItem editToolStripMenuItem;
             System.Windows.Forms.ToolStripMenuItem viewToolStripMenuItem;
             System.Windows.Forms.ToolStripMenuItem languageToolStripMenuItem;
             System.Windows.Forms.ToolStripMenuItem helpToolStripMenuItem;
@@ -115,7 +115,7 @@ namespace PrivoTra.ComboDemo
             fileToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             toolStripSeparator1 = new System.Windows.Forms.ToolStripSeparator();
             toolStripSeparator2 = new System.Windows.Forms.ToolStripSeparator();
-            aDONETToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
+            editToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             viewToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             languageToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
             helpToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
@@ -204,14 +204,14 @@ namespace PrivoTra.ComboDemo
             this.menuExit.Text = "&Exit";
             this.menuExit.Click += new System.EventHandler(this.menuExit_Click);
             // 
-            // aDONETToolStripMenuItem
+            // editToolStripMenuItem
             // 
-            aDONETToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
+            editToolStripMenuItem.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
             this.menuOpen,
             this.menuDelete});
-            aDONETToolStripMenuItem.Name = "aDONETToolStripMenuItem";
-            aDONETToolStripMenuItem.Size = new System.Drawing.Size(39, 20);
-            aDONETToolStripMenuItem.Text = "&Edit";
+            editToolStripMenuItem.Name = "editToolStripMenuItem";
+            editToolStripMenuItem.Size = new System.Drawing.Size(39, 20);
+            editToolStripMenuItem.Text = "&Edit";
             // 
             // menuOpen
             // 
@@ -223,10 +223,7 @@ namespace PrivoTra.ComboDemo
             // menuDelete
             // 
             this.menuDelete.Name = "menuDelete";
-            this.menuDelete.ShortcutKeys = ((System.Windows.Forms.Keys)(((((System.Windows.Forms.Keys.Control | System.Windows.Forms.Keys.Space)
-                        | System.Windows.Forms.Keys.Back)
-                        | System.Windows.Forms.Keys.MButton)
-                        | System.Windows.Forms.Keys.RButton)));
+            this.menuDelete.ShortcutKeys = ((System.Windows.Forms.Keys)((System.Windows.Forms.Keys.Control | System.Windows.Forms.Keys.Delete)));
             this.menuDelete.Size = new System.Drawing.Size(276, 22);
             this.menuDelete.Text = "&Delete selected appointment";
             this.menuDelete.Click += new System.EventHandler(this.menuDelete_Click);
@@ -528,7 +525,7 @@ namespace PrivoTra.ComboDemo
             this.menuStrip1.Dock = System.Windows.Forms.DockStyle.None;
             this.menuStrip1.Items.AddRange(new System.Windows.Forms.ToolStripItem[] {
             fileToolStripMenuItem,
-            aDONETToolStripMenuItem,
+            editToolStripMenuItem,
             viewToolStripMenuItem,
             languageToolStripMenuItem,
             helpToolStripMenuItem});
