@@ -177,7 +177,7 @@ Public Class MainForm
 
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
+    Private Sub AboutMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         PrivoTra.Forms.Demo.Show(False)
     End Sub
 
