@@ -91,7 +91,6 @@ namespace PrivoTra.GanttDemo
     private void rs_QueryAppointmentDrag(object sender, PrivoTra.Calendars.QueryAppointmentDragEventArgs args)
     {
       ResourceCollection rc = rs.Resources;
-      Resource res = rc[args.Appointment.ResourceIndex];
       // Bars with a BusyColor are header bars. They only follow their tasks.
       if (args.Appointment.BusyColor != Color.Empty)
       {
